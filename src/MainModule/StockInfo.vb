@@ -74,7 +74,7 @@ Friend Class StockInfo
             ' same offset in the output as it had in the input.
             MainSentence = RecordBeingProcessed.Substring(158, 600)
 
-            objStockQuote.Symbol = RecordBeingProcessed.Substring(10, 15).TrimEnd
+            objStockQuote.Symbol = RecordBeingProcessed.Substring(10, 10).TrimEnd
             AssignCurrentStockValues()
             ' This lets the form repaint with the current symbol while the loop holds the UI
             ' thread.
@@ -249,6 +249,7 @@ Friend Class StockInfo
             If Change = "N/A" Then
                 objStockQuote.Change = CStr(0)
             End If
+            decChange = CDec(objStockQuote.Change)
             If decChange > 0 Then
                 .txtChange.ForeColor = Color.Green
                 .txtPercentChange.ForeColor = Color.Green
@@ -363,6 +364,7 @@ Friend Class StockInfo
             PreviousVolumeString = RecordBeingProcessed.Substring(ColumnCounter - 1, 12)
             PreviousVolumeString = PreviousVolumeString.Trim     '   Trim the blanks out of the number.
             PreviousVolumeString = PreviousVolumeString.Replace(",", "")    '   Remove any commas from the text string.
+            VolumeFromDaysAgo(NumberOfDaysAgo) = 0
             If IsNumeric(PreviousVolumeString) Then
                 PreviousVolumeInteger = Convert.ToInt32(PreviousVolumeString)
                 VolumeFromDaysAgo(NumberOfDaysAgo) = PreviousVolumeInteger
@@ -412,7 +414,7 @@ Friend Class StockInfo
         End If
         If objStockQuote.Volume = "N/A" Then
             Volume = Convert.ToString(0)
-
+            VolumeFromThisRecord = 0
         ElseIf IsNumeric(objStockQuote.Volume) Then
             ' The commas must be removed before Convert.ToInt32, which rejects "1,234".
             VolumeFromThisRecord = (Convert.ToInt32(Volume.Replace(",", "")))

@@ -19,15 +19,15 @@ Public Class clsStockQuote
     Private Const INTERNET_FLAG_RELOAD = &H80000000
 
     Private Declare Ansi Function InternetOpen Lib "wininet.dll" Alias "InternetOpenA" _
-        (ByVal sAgent As String, ByVal lAccessType As Integer, ByVal sProxyName As String, _
-         ByVal sProxyBypass As String, ByVal lFlags As Integer) As Integer
+        (ByVal sAgent As String, ByVal lAccessType As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal sProxyName As String, _
+         <MarshalAs(UnmanagedType.LPStr)> ByVal sProxyBypass As String, ByVal lFlags As Integer) As Integer
 
     '//Syntax://
     'InternetOpenUrl( HINternet, sUrl, 'sHeaders,'lHeadersLength,'lFlags, lContext )
     Private Declare Ansi Function InternetOpenUrl Lib "wininet.dll" _
        Alias "InternetOpenUrlA" (ByVal hOpen As Integer, _
                                  ByVal sURL As String, _
-                                 ByVal sHeaders As String, _
+                                 <MarshalAs(UnmanagedType.LPStr)> ByVal sHeaders As String, _
                                  ByVal lLength As Integer, _
                                  ByVal lFlags As Integer, _
                                  ByVal lContext As Integer) As Integer
