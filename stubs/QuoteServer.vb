@@ -22,7 +22,7 @@ Public Module QuoteServer
                 Do While reader.ReadLine() <> ""
                 Loop
                 Dim body As String = Answer(requestLine) & vbCrLf
-                Dim reply As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Type: text/plain" & vbCrLf & _
+                Dim reply As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & _
                     "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf & body)
                 stream.Write(reply, 0, reply.Length)
             End Using
