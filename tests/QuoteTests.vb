@@ -23,7 +23,7 @@ Public Class QuoteTests
     End Sub
 
     <Fact>
-    Public Sub GetQuoteFillsTheScreenAndColoursTheChange()
+    Public Sub GetQuoteFillsTheScreenColoursTheChangeAndIgnoresAnEmptySymbol()
         Environment.SetEnvironmentVariable("http_proxy", QuoteStandIn.Running)
         Using screen As New Form1
             screen.Show()
@@ -39,18 +39,9 @@ Public Class QuoteTests
             screen.txtSymbol.Text = "KO"
             screen.cmdGetQuote.PerformClick()
             Assert.Equal(Color.Black, screen.txtChange.ForeColor)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub EmptySymbolLeavesTheScreenAsItWas()
-        Environment.SetEnvironmentVariable("http_proxy", QuoteStandIn.Running)
-        Using screen As New Form1
-            screen.Show()
-            screen.txtPrice.Text = "1.00"
             screen.txtSymbol.Text = ""
             screen.cmdGetQuote.PerformClick()
-            Assert.Equal("1.00", screen.txtPrice.Text)
+            Assert.Equal("62.15", screen.txtPrice.Text)
         End Using
     End Sub
 
