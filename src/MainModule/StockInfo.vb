@@ -55,7 +55,7 @@ Friend Class StockInfo
         Dim MainSentence As String
         Dim SumOfTheSquares As Long
         Dim TotalTime As Double
-        Dim TotalVolumeFor10Days As Integer = 0
+        Dim TotalVolumeFor10Days As Long = 0
         Dim TotalVolumeForThisDownload As Long = 0
         Dim NowTime As String = ""
         Dim VolumeFromDaysAgo(10) As Integer
@@ -69,6 +69,7 @@ Friend Class StockInfo
             SumOfTheSquares = 0
 
             ExcludeRecordsNotTraded(RecordBeingProcessed)
+            If RecordBeingProcessed Is Nothing Then Exit Do
             ' The fixed fields built below take 155 characters, plus Space(3), which makes 158. So
             ' this 600-character volume history, four runs of 150 characters each, lands at the
             ' same offset in the output as it had in the input.
@@ -118,7 +119,7 @@ Friend Class StockInfo
         End
     End Sub
 
-    Sub AnalyzeChangeInVolume(ByVal NotificationFileName As String, ByVal SumOfTheSquares As Long, ByVal TotalVolumeFor10Days As Integer, ByRef VolumeFromThisRecord As Integer)
+    Sub AnalyzeChangeInVolume(ByVal NotificationFileName As String, ByVal SumOfTheSquares As Long, ByVal TotalVolumeFor10Days As Long, ByRef VolumeFromThisRecord As Integer)
         '  This sub uses the SumOfTheSquares, Total Volume for the Last 10 days, Avg Volume, the delta and percentage delta between
         '      the Avg Volume and Current Volume, Standard Deviation and the Z Score. If the Z-Score is lower than -3 or
         '      higher than +3 than there is a statistically significant change in the Volume. In this case the percentage change
@@ -225,10 +226,11 @@ Friend Class StockInfo
     Sub ExcludeRecordsNotTraded(ByRef RecordBeingProcessed)
         '   This routine gets the next record from the current stock file. And check for records with a price of N/A. 
         Do
-            ' This keeps reading until a line's three characters at offset 42 are not "N/A".
+            ' This keeps reading until a line's three characters at offset 42 are not "N/A", or
+            ' the file ends.
             ' Skipped lines are never written to the output.
             RecordBeingProcessed = StockSymbolReadFromList.ReadLine
-        Loop While RecordBeingProcessed.Substring(42, 3).TrimEnd = "N/A"
+        Loop While RecordBeingProcessed IsNot Nothing AndAlso RecordBeingProcessed.Substring(42, 3).TrimEnd = "N/A"
     End Sub
 
     Sub FillInFormWithCurrentStock()
@@ -356,7 +358,7 @@ Friend Class StockInfo
         RecordBeingProcessed = StockSymbolReadFromList.ReadLine
         '   Create the output file and put the titles on it. Then start reading the input file(Set of symbols).
     End Sub
-    Sub ReadVolumeForLastTenDays(ByVal ColumnCounter As Integer, ByRef PreviousVolumeString As String, ByRef RecordBeingProcessed As String, ByRef PreviousVolumeInteger As Integer, ByRef NumberOfDaysAgo As Integer, ByRef SumOfTheSquares As Long, ByRef TotalVolumeFor10Days As Integer, ByRef VolumeFromDaysAgo() As Integer)
+    Sub ReadVolumeForLastTenDays(ByVal ColumnCounter As Integer, ByRef PreviousVolumeString As String, ByRef RecordBeingProcessed As String, ByRef PreviousVolumeInteger As Integer, ByRef NumberOfDaysAgo As Integer, ByRef SumOfTheSquares As Long, ByRef TotalVolumeFor10Days As Long, ByRef VolumeFromDaysAgo() As Integer)
         '   Read the 10 previous volumes
         For NumberOfDaysAgo = 1 To 10
             ' ColumnCounter is 1-based, hence the - 1 for Substring. Commas and blanks are
@@ -412,7 +414,7 @@ Friend Class StockInfo
         If objStockQuote.Opening = "N/A" Then
             Opening = Convert.ToString(0)
         End If
-        If objStockQuote.Volume = "N/A" Then
+        If Not IsNumeric(objStockQuote.Volume) Then
             Volume = Convert.ToString(0)
             VolumeFromThisRecord = 0
         ElseIf IsNumeric(objStockQuote.Volume) Then

@@ -159,7 +159,7 @@ Public Class clsStockQuote
         If NumberofOccurrences(sStockQuote, ",") < 12 Then
             Call NA()
         Else
-            sStockArray = Split(sStockQuote, ",")
+            sStockArray = Split(sStockQuote, ",", 13)
 
             ' Get yahoo option companies sometimes have a crlf so trim it
             psSymbol = StripQuote(sStockArray(0))
