@@ -33,7 +33,6 @@ Friend Class StockInfo
         '   This subroutine reads the Nasdaq and NYSE files, one record at a time, looking for a particular
         '   stock symbol. It then saves specific fields for the calendar year.
         Dim ColumnCounter As Integer
-        Dim decChange As Decimal
         Dim CurrentStockString As String
         Dim NumberOfDaysAgo As Integer
         Dim PreviousFileName As String
@@ -45,7 +44,6 @@ Friend Class StockInfo
         Dim StartTime As Double = Timer
         Dim StartTimeString As String = Now
 
-        decChange = 0
         CurrentStockString = ""
         PreviousFileName = ""
         PreviousVolumeString = Nothing
@@ -57,7 +55,6 @@ Friend Class StockInfo
         Dim TotalTime As Double
         Dim TotalVolumeFor10Days As Long = 0
         Dim TotalVolumeForThisDownload As Long = 0
-        Dim NowTime As String = ""
         Dim VolumeFromDaysAgo(10) As Integer
         Dim VolumeFromThisRecord As Integer
 
@@ -216,9 +213,7 @@ Friend Class StockInfo
         For NumberOfDaysAgo = 1 To 9
             ColumnCounter += 15
             CurrentStockString = CurrentStockString.Remove(ColumnCounter - 1, 12)
-            Dim CalcVolumeInteger = VolumeFromDaysAgo(NumberOfDaysAgo)
-            Dim CalcVolumeNumericString = CalcVolumeInteger.ToString("N0")
-            CurrentStockString = CurrentStockString.Insert(ColumnCounter - 1, CalcVolumeNumericString.PadLeft(12))
+            CurrentStockString = CurrentStockString.Insert(ColumnCounter - 1, VolumeFromDaysAgo(NumberOfDaysAgo).ToString("N0").PadLeft(12))
         Next
         CurrentStockBeingWrittenToFile.WriteLine(CurrentStockString)
     End Sub
