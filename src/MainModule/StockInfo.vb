@@ -412,7 +412,7 @@ Friend Class StockInfo
         If Not IsNumeric(objStockQuote.Volume) Then
             Volume = Convert.ToString(0)
             VolumeFromThisRecord = 0
-        ElseIf IsNumeric(objStockQuote.Volume) Then
+        Else
             ' The commas must be removed before Convert.ToInt32, which rejects "1,234".
             VolumeFromThisRecord = (Convert.ToInt32(Volume.Replace(",", "")))
         End If
